@@ -103,8 +103,8 @@ Partial Public Class VoucherUpdateForm
         dtFindHelpData = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mFindQuery)
         FindGrid.DataSource = dtFindHelpData.DefaultView
         With FindGrid
-            .Columns("vochdate").Width = 75
-            .Columns("vochdate").HeaderText = "Date"
+            .Columns("VochDate").Width = 75
+            .Columns("VochDate").HeaderText = "Date"
             .Columns("VochType").Width = 50
             .Columns("VochType").HeaderText = "Type"
             .Columns("VochNo").Width = 75
@@ -130,7 +130,7 @@ Partial Public Class VoucherUpdateForm
             .Columns("Credit").HeaderText = "Credit"
 
         End With
-        With FindGrid.Columns("debit")
+        With FindGrid.Columns("Debit")
             ' Typing the columns as Double lets the N2 format apply separators and two decimals
             ' using the form's culture.
             .ValueType = GetType(System.Double)
@@ -206,7 +206,7 @@ Partial Public Class VoucherUpdateForm
         RefrPrnt(2)
     End Sub
 
-    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrvw.Click
+    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
         RefrPrnt(1)
     End Sub
 
