@@ -139,6 +139,7 @@ Partial Public Class VoucherUpdateForm
             mQuery = mQuery & "cheqdate='',"
             mQuery = mQuery & "cheqdrwn='',"
             mQuery = mQuery & "iscancel=0,cancuser='',cancdttm='',"
+            mQuery = mQuery & "docname='" & SqlStr(Trim(docname.Text)) & "',"
 
             mQuery = mQuery & "updtuser='" & SqlStr(sUserId) & "',"
             mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd hh:mm") & "' "

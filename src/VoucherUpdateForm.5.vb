@@ -19,6 +19,7 @@ Partial Public Class VoucherUpdateForm
             End If
             ' The status text is cleared to a single space before any lookup.
             txtMessage.Text = " "
+            mErrMessage = " "
             If MIs_HelpKey Then
                 With DataGridView1
                     If UCase(.Columns(.CurrentCell.ColumnIndex).Name) = "ACCTCODE" Then
@@ -287,6 +288,7 @@ Partial Public Class VoucherUpdateForm
                     End If
                 End If
             End With
+            txtMessage.Text = mErrMessage
 
             ' The totals refresh on every path that passes the guard, including columns that have
             ' no check.

@@ -264,10 +264,10 @@ Partial Public Class VoucherUpdateForm
             If Not My.Computer.FileSystem.DirectoryExists(sStartupPath & "\documents") Then
                 My.Computer.FileSystem.CreateDirectory(sStartupPath & "\documents")
             End If
-            ' Walks back from the end of the path to the last backslash to get the bare file name.
-            ' For example, "C:\scans\jv12.pdf" gives "jv12.pdf".
+            ' Walks back from the end of the path to the last backslash or slash to get the bare file
+            ' name. For example, "C:\scans\jv12.pdf" and "/scans/jv12.pdf" give "jv12.pdf".
             For i = Len(fll) To 1 Step -1
-                If Mid(fll, i, 1) = "\" Then
+                If Mid(fll, i, 1) = "\" Or Mid(fll, i, 1) = "/" Then
                     Exit For
                 End If
                 fln = Mid(fll, i, 1) & fln
