@@ -25,7 +25,7 @@ Partial Public Class VoucherUpdateForm
             res = MsgBox("Difference must be NIL in order to save the voucher", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
-        If misErrors <= 0 And DataGridView1.Rows.Count <= 0 Then
+        If misErrors <= 0 And DataGridView1.Rows.Count <= IIf(DataGridView1.AllowUserToAddRows, 1, 0) Then
             res = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If

@@ -152,4 +152,14 @@ Public Module TestSession
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Adds a line with the Add button and types its branch, account and amounts.</summary>
+    Public Sub AddLine(ByVal form As VoucherUpdateForm, ByVal branch As String, ByVal account As String, ByVal debit As String, ByVal credit As String)
+        form.BAdd.PerformClick()
+        Dim row As Integer = form.DataGridView1.Rows.Cast(Of DataGridViewRow)().Last(Function(r) Not r.IsNewRow).Index
+        TypeCell(form, row, "brancode", branch)
+        TypeCell(form, row, "acctcode", account)
+        TypeCell(form, row, "dramount", debit)
+        TypeCell(form, row, "cramount", credit)
+    End Sub
+
 End Module
