@@ -16,25 +16,21 @@ End Class
 Public Class DataGridViewNumericTextBoxCell
     Inherits DataGridViewTextBoxCell
 
-    Public Overrides ReadOnly Property EditType As Type
-        Get
-            Return GetType(DataGridViewNumericTextBoxEditingControl)
-        End Get
-    End Property
+    ''' <summary>
+    ''' The grid shares one text box among its text columns, so the key filter is attached once
+    ''' and checks which column is being edited.
+    ''' </summary>
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        RemoveHandler DataGridView.EditingControl.KeyPress, AddressOf FilterKey
+        AddHandler DataGridView.EditingControl.KeyPress, AddressOf FilterKey
+    End Sub
 
-End Class
-
-Public Class DataGridViewNumericTextBoxEditingControl
-    Inherits DataGridViewTextBoxEditingControl
-
-    Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
-        Dim grid As DataGridView = EditingControlDataGridView
-        Dim column = TryCast(grid.Columns(grid.CurrentCell.ColumnIndex), DataGridViewNumericTextBoxColumn)
-        Dim decimalOk As Boolean = column IsNot Nothing AndAlso column.AllowDecimal AndAlso Not Text.Replace(SelectedText, "").Contains(".")
-        If Not (Char.IsDigit(e.KeyChar) OrElse Char.IsControl(e.KeyChar) OrElse (e.KeyChar = "."c AndAlso decimalOk)) Then
-            e.Handled = True
-        End If
-        MyBase.OnKeyPress(e)
+    Private Shared Sub FilterKey(ByVal sender As Object, ByVal e As KeyPressEventArgs)
+        Dim box As TextBox = DirectCast(sender, TextBox)
+        Dim column = TryCast(DirectCast(sender, IDataGridViewEditingControl).EditingControlDataGridView.CurrentCell.OwningColumn, DataGridViewNumericTextBoxColumn)
+        If column Is Nothing OrElse Char.IsDigit(e.KeyChar) OrElse Char.IsControl(e.KeyChar) Then Return
+        e.Handled = Not (e.KeyChar = "."c AndAlso column.AllowDecimal AndAlso Not box.Text.Remove(box.SelectionStart, box.SelectionLength).Contains("."))
     End Sub
 
 End Class

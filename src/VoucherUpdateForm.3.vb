@@ -495,8 +495,8 @@ skipit:
         On Error Resume Next
         With Me.DataGridView1
             ' The first cell of the new row gets the next line number, one more than the current
-            ' row count.
-            Call .Rows.Add(New Object() {Val(Me.DataGridView1.Rows.Count.ToString) + 1})
+            ' row count, not counting the grid's new-row line.
+            Call .Rows.Add(New Object() {Val(Me.DataGridView1.Rows.Count.ToString) + IIf(.AllowUserToAddRows, 0, 1)})
         End With
         On Error GoTo 0
 

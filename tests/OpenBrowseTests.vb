@@ -86,8 +86,7 @@ Public Class OpenBrowseTests
                      form.TabControl1.SelectedTab = form.TabPage2
                      form.FindAcct.Focus()
                      SendKeys.Send("{ENTER}")
-                     RunMessageLoop(form)
-                     Assert.Same(form.FindNow, form.ActiveControl)
+                     Assert.Same(form.FindNow, RunMessageLoop(form, Function() form.ActiveControl))
                  End Sub)
     End Sub
 

@@ -114,18 +114,25 @@ Public Module TestSession
 
     ''' <summary>
     ''' Runs the message loop for a while, as the application's own loop does, so that keys are
-    ''' pre-processed (Mono's DoEvents leaves out ProcessCmdKey).
+    ''' pre-processed (Mono's DoEvents leaves out ProcessCmdKey). Mono ends a loop of a thread
+    ''' other than the first by a quit message to the form's window, and then disposes the form:
+    ''' read returns what the test needs of it before that.
     ''' </summary>
-    Public Sub RunMessageLoop(ByVal form As Form)
-        Dim loopContext As New ApplicationContext(form)
+    Public Function RunMessageLoop(Of T)(ByVal form As Form, ByVal read As Func(Of T)) As T
+        Dim result As T
+        Dim xplat = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim postMessage = xplat.GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).First(Function(m) m.Name = "PostMessage")
+        Dim quit = [Enum].ToObject(postMessage.GetParameters()(1).ParameterType, &H12)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 500}
         AddHandler timer.Tick, Sub()
                                    timer.Stop()
-                                   loopContext.ExitThread()
+                                   result = read()
+                                   postMessage.Invoke(Nothing, {form.Handle, quit, IntPtr.Zero, IntPtr.Zero})
                                End Sub
         timer.Start()
-        Application.Run(loopContext)
-    End Sub
+        Application.Run(New ApplicationContext)
+        Return result
+    End Function
 
     ''' <summary>Raises a control's protected event, as a mouse would.</summary>
     Public Sub Raise(ByVal control As Control, ByVal onEvent As String, ByVal args As EventArgs)
