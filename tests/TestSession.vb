@@ -74,6 +74,7 @@ Public Module TestSession
         Dim pending As New Queue(Of Action(Of Form))(replies)
         Dim seen As New List(Of Form)
         Dim unexpected As String = Nothing
+        Dim failure As Exception = Nothing
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
                                    For Each window In Application.OpenForms.Cast(Of Form)().ToList()
@@ -83,7 +84,12 @@ Public Module TestSession
                                                unexpected = If(MessageText(window), window.Text)
                                                window.DialogResult = DialogResult.Cancel
                                            Else
-                                               pending.Dequeue()(window)
+                                               Try
+                                                   pending.Dequeue()(window)
+                                               Catch ex As Exception
+                                                   failure = ex
+                                                   window.DialogResult = DialogResult.Cancel
+                                               End Try
                                            End If
                                        End If
                                    Next
@@ -95,6 +101,7 @@ Public Module TestSession
         Finally
             timer.Stop()
         End Try
+        If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
         Assert.True(unexpected Is Nothing, "unexpected window: " & unexpected)
         Assert.True(pending.Count = 0, "a window the test answers did not open")
     End Sub
