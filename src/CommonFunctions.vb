@@ -34,7 +34,8 @@ Public Module CommonFunctions
         Dim helpForm As New Form With {.Name = "HelpShow", .Text = "Select " & helpName, .Size = New Size(420, 360),
                                        .StartPosition = FormStartPosition.CenterParent, .KeyPreview = True}
         Dim grid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .DataSource = data, .RowHeadersVisible = False,
-                                           .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect}
+                                           .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+                                           .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Dim pick = Sub(row As Integer)
                        If row < 0 OrElse row >= grid.Rows.Count Then Exit Sub
                        picked = Convert.ToString(grid.Rows(row).Cells(returnField).Value)
