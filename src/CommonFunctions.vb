@@ -37,7 +37,7 @@ Public Module CommonFunctions
                                            .AllowUserToAddRows = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
                                            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Dim pick = Sub(row As Integer)
-                       If row < 0 OrElse row >= grid.Rows.Count Then Exit Sub
+                       If row < 0 Then Exit Sub
                        picked = Convert.ToString(grid.Rows(row).Cells(returnField).Value)
                        helpForm.Close()
                    End Sub

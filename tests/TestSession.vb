@@ -39,11 +39,7 @@ Public Module TestSession
     End Sub
 
     Public Function Rows(ByVal sql As String) As DataTable
-        Dim data As New DataTable
-        Using adapter As New MySqlDataAdapter(sql, ConnStr)
-            adapter.Fill(data)
-        End Using
-        Return data
+        Return getdata(dsnCompType, ConnStr, sql)
     End Function
 
     ''' <summary>Opens the form, runs the test on its UI thread and closes it.</summary>
