@@ -133,6 +133,12 @@ Partial Public Class VoucherUpdateForm
             Tdramount.Text = 0
             Tcramount.Text = 0
             docname.Text = ""
+            entruser.Text = ""
+            EnterDateTimeBox.Text = ""
+            updtuser.Text = ""
+            UpdateDateTimeBox.Text = ""
+            cancuser.Text = ""
+            cancdttm.Text = ""
             ' CurRec is 0 when there is no record. In add mode that means a new voucher, which
             ' shows a placeholder number until it is saved.
             If CurRec <= 0 Then

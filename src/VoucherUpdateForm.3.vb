@@ -64,6 +64,8 @@ Partial Public Class VoucherUpdateForm
 
         ' A number is assigned only when the box is blank or zero, so editing a loaded voucher
         ' keeps its number.
+        Dim mNewVoch As Boolean = Val(vochno.Text) <= 0
+NewNumber:
         If Val(vochno.Text) <= 0 Then
             basedocno = ""
             mMaxQuery = "select max(vochno) as MaxVochno "
@@ -97,9 +99,10 @@ Partial Public Class VoucherUpdateForm
         mQuery = "vochtype='" & SqlStr(Trim(vochtype.Text)) & "' "
         mQuery = mQuery & "and vochno='" & SqlStr(Trim(vochno.Text)) & "' "
 
-        ' The header row is inserted only when absent. The update below then runs for both new and
-        ' existing vouchers.
-        If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) = True Then
+        ' The header row of a new voucher is always inserted, so a number that another user has
+        ' just saved is never taken over. The update below then runs for both new and existing
+        ' vouchers.
+        If Not mNewVoch AndAlso check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) = True Then
 
         Else
 
@@ -112,7 +115,7 @@ Partial Public Class VoucherUpdateForm
 
 
 
-            mQuery = mQuery + "0,'','','" & SqlStr(sUserId) & "','" & Format(Now, "yyyyMMdd hh:mm") & "'"
+            mQuery = mQuery + "0,'','','" & SqlStr(sUserId) & "','" & Format(Now, "yyyyMMdd HH:mm") & "'"
 
             mQuery = mQuery & ")"
 
@@ -121,6 +124,10 @@ Partial Public Class VoucherUpdateForm
 
             If Len(Trim(mErrMessage)) <= 0 Then
                 CurRec = vbNull
+            ElseIf mNewVoch AndAlso InStr(mErrMessage, "Duplicate entry") > 0 Then
+                ' Another user saved this number first: the next one is taken.
+                vochno.Text = ""
+                GoTo NewNumber
             Else
                 MsgBox(mQuery & " - " & mErrMessage)
                 Exit Sub
@@ -142,7 +149,7 @@ Partial Public Class VoucherUpdateForm
             mQuery = mQuery & "docname='" & SqlStr(Trim(docname.Text)) & "',"
 
             mQuery = mQuery & "updtuser='" & SqlStr(sUserId) & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd HH:mm") & "' "
 
             mQuery = mQuery & "where vochtype='" & SqlStr(vochtype.Text) & "' and vochno='" & SqlStr(vochno.Text) & "' "
 

@@ -187,9 +187,8 @@ Partial Public Class VoucherUpdateForm
                         End If
                     End If
                 ElseIf UCase(.Columns(.CurrentCell.ColumnIndex).Name) = "H_REFNO" Then
-                    ' CInt needs a numeric account code here. A blank or non-numeric acctcode
-                    ' raises an exception instead of becoming 0 as Val does elsewhere.
-                    DataGridView1.CurrentRow.Cells("refno").Value = HelpShow("SALES_REFNO", Me.Name, "", "RefNo", CInt(DataGridView1.CurrentRow.Cells("acctcode").Value), "")
+                    ' A blank or non-numeric acctcode becomes 0 through Val, as elsewhere.
+                    DataGridView1.CurrentRow.Cells("refno").Value = HelpShow("SALES_REFNO", Me.Name, "", "RefNo", Val(DataGridView1.CurrentRow.Cells("acctcode").Value), "")
                 ElseIf UCase(.Columns(.CurrentCell.ColumnIndex).Name) = "H_REFDATE" Then
                     SelectPickDate = False
                     Dim DatePicker As New ADPickDate

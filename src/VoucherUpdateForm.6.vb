@@ -226,6 +226,7 @@ Partial Public Class VoucherUpdateForm
             ' The document is handed over as text, so the preview needs no file on disk.
             .WebBrowser1.DocumentText = mHtmlstr
             .ShowDialog()
+            .Dispose()
         End With
 
     End Sub
@@ -247,8 +248,8 @@ Partial Public Class VoucherUpdateForm
         Dim osds As OpenFileDialog
         osds = New OpenFileDialog()
         osds.InitialDirectory = Trim(fll)
-        ' Lets the user type a file name that does not exist yet. Only the folder is checked.
-        osds.CheckFileExists = False
+        ' The dialog refuses a typed file name that does not exist, since the file is copied below.
+        osds.CheckFileExists = True
         osds.CheckPathExists = True
         If Not osds.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Exit Sub
@@ -415,7 +416,7 @@ Partial Public Class VoucherUpdateForm
         stbhtml.Append("</tr>")
 
         ' One table row per grid row. DBNull cells become a non-breaking space so the cell borders
-        ' still draw.
+        ' still draw. Text cells are HTML-encoded, so stored markup shows as text.
         For mrow As Integer = 0 To Me.DataGridView1.Rows.Count - 1
             stbhtml.Append("<tr align='left' valign='top'>")
             stbhtml.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")
@@ -436,35 +437,35 @@ Partial Public Class VoucherUpdateForm
             If IsDBNull(DataGridView1.Rows(mrow).Cells("brandesc").Value) Then
                 stbhtml.Append("&nbsp;")
             Else
-                stbhtml.Append(DataGridView1.Rows(mrow).Cells("brandesc").Value)
+                stbhtml.Append(Net.WebUtility.HtmlEncode(Convert.ToString(DataGridView1.Rows(mrow).Cells("brandesc").Value)))
             End If
             stbhtml.Append("</td>")
             stbhtml.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(mrow).Cells("acctcode").Value) Then
                 stbhtml.Append("&nbsp;")
             Else
-                stbhtml.Append(DataGridView1.Rows(mrow).Cells("acctcode").Value)
+                stbhtml.Append(Net.WebUtility.HtmlEncode(Convert.ToString(DataGridView1.Rows(mrow).Cells("acctcode").Value)))
             End If
             stbhtml.Append("</td>")
             stbhtml.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(mrow).Cells("acctdesc").Value) Then
                 stbhtml.Append("&nbsp;")
             Else
-                stbhtml.Append(DataGridView1.Rows(mrow).Cells("acctdesc").Value)
+                stbhtml.Append(Net.WebUtility.HtmlEncode(Convert.ToString(DataGridView1.Rows(mrow).Cells("acctdesc").Value)))
             End If
             stbhtml.Append("</td>")
             stbhtml.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(mrow).Cells("refno").Value) Then
                 stbhtml.Append("&nbsp;")
             Else
-                stbhtml.Append(DataGridView1.Rows(mrow).Cells("refno").Value)
+                stbhtml.Append(Net.WebUtility.HtmlEncode(Convert.ToString(DataGridView1.Rows(mrow).Cells("refno").Value)))
             End If
             stbhtml.Append("</td>")
             stbhtml.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(mrow).Cells("remarks").Value) Then
                 stbhtml.Append("&nbsp;")
             Else
-                stbhtml.Append(DataGridView1.Rows(mrow).Cells("remarks").Value)
+                stbhtml.Append(Net.WebUtility.HtmlEncode(Convert.ToString(DataGridView1.Rows(mrow).Cells("remarks").Value)))
             End If
             stbhtml.Append("</td>")
             stbhtml.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")

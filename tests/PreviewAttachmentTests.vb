@@ -36,6 +36,7 @@ Public Class PreviewAttachmentTests
     ''' </summary>
     <Fact>
     Public Sub Preview_OpensTheReportWindowWithTheVoucherAsHtml()
+        StartSession("update gltran set remarks='<b>Settled</b> & paid' where vochno='26120002' and tranno=1")
         Dim html As String = Nothing
         WithForm(Sub(form)
                      Answer(Sub() form.PreviewButton.PerformClick(),
@@ -49,6 +50,7 @@ Public Class PreviewAttachmentTests
                           ">IB7<", ">750.00<", "Total : </td><td align='right' valign='top' style='border: solid 1px blue;'>750.00</td>", "Verified By"}
             Assert.Contains(part, html)
         Next
+        Assert.Contains(">&lt;b&gt;Settled&lt;/b&gt; &amp; paid<", html)
     End Sub
 
     <Fact>
@@ -70,6 +72,22 @@ Public Class PreviewAttachmentTests
         Using web As New WebClient
             Assert.Equal("paid in full", web.DownloadString(MWeb_URL_Docs & "JV_26120002_receipt%2012.txt"))
         End Using
+    End Sub
+
+    ''' <summary>The dialog refuses a typed name that does not exist; the user then cancels it.</summary>
+    <Fact>
+    Public Sub Attachment_AFileNameThatDoesNotExist_IsRefusedByTheDialog()
+        WithForm(Sub(form)
+                     form.cmdEdt.PerformClick()
+                     Answer(Sub() form.PickFile.PerformClick(),
+                            Sub(window) window.BeginInvoke(Sub()
+                                                               ChooseFile(Path.Combine(Path.GetTempPath(), "no such scan.txt"))(window)
+                                                               window.DialogResult = DialogResult.Cancel
+                                                           End Sub),
+                            Press(DialogResult.OK))
+                     Assert.Equal("", form.docname.Text)
+                 End Sub)
+        Assert.Contains("no such scan.txt", Messages.Single())
     End Sub
 
     <Fact>

@@ -1,3 +1,7 @@
+Imports System.Threading
+Imports System.Threading.Tasks
+Imports MySql.Data.MySqlClient
+
 ''' <summary>New, save, edit, undo, copy and cancel vouchers (jobs 3 to 6).</summary>
 Public Class VoucherSaveTests
 
@@ -11,6 +15,7 @@ Public Class VoucherSaveTests
 
     <Fact>
     Public Sub NewVoucher_TwoBalancedLines_SavesUnderTheNextNumberOfItsMonth()
+        Dim stamps As New List(Of String) From {Format(Now, "yyyyMMdd HH:mm")}
         WithForm(Sub(form)
                      For Each expected In {"27010001", "27010002"}
                          form.NewButton.PerformClick()
@@ -25,8 +30,11 @@ Public Class VoucherSaveTests
                      Assert.False(form.SaveButton.Enabled)
                      Assert.Equal(2, form.DataGridView1.Rows.Count)
                  End Sub)
+        stamps.Add(Format(Now, "yyyyMMdd HH:mm"))
         Dim header = Rows("select * from glmast where vochno='27010001'").Rows(0)
         Assert.Equal("TESTER", header("entruser"))
+        Assert.Contains(CStr(header("entrdttm")), stamps)
+        Assert.Contains(CStr(header("updtdttm")), stamps)
         Assert.Equal(New Date(2027, 1, 15), header("vochdate"))
         Dim saved = Lines("27010001")
         Assert.Equal(2, saved.Rows.Count)
@@ -34,6 +42,38 @@ Public Class VoucherSaveTests
         Assert.Equal("D", saved.Rows(0)("drcrtype"))
         Assert.Equal(250D, CDec(saved.Rows(1)("cramount")))
         Assert.Equal(2, CInt(saved.Rows(1)("brancode")))
+    End Sub
+
+    ''' <summary>
+    ''' Another user's save of the same number is still open when the form reads the highest
+    ''' number; it commits once the form's insert of that number waits for it.
+    ''' </summary>
+    <Fact>
+    Public Sub NewVoucher_SavedAtTheSameMomentAsAnother_TakesTheNextNumber()
+        Using other As New MySqlConnection(ConnStr)
+            other.Open()
+            Dim otherSave = other.BeginTransaction()
+            Call New MySqlCommand("insert into glmast (vochtype,vochno,entruser) values ('JV','26120003','OTHER')", other, otherSave).ExecuteNonQuery()
+            Call New MySqlCommand("insert into gltran (vochtype,vochno,tranno,acctcode) values ('JV','26120003',1,'1100')", other, otherSave).ExecuteNonQuery()
+            Dim commit = Task.Run(Sub()
+                                      Dim waited = 0
+                                      Do While waited < 100 AndAlso Rows("select 1 from information_schema.processlist where info like 'Insert Into glmast%'").Rows.Count = 0
+                                          Thread.Sleep(50)
+                                          waited += 1
+                                      Loop
+                                      otherSave.Commit()
+                                  End Sub)
+            WithForm(Sub(form)
+                         form.cmdCopy.PerformClick()
+                         form.vochdate.Value = New Date(2026, 12, 20)
+                         Answer(Sub() form.SaveButton.PerformClick())
+                         Assert.Equal("26120004", form.vochno.Text)
+                     End Sub)
+            commit.Wait()
+        End Using
+        Assert.Equal("OTHER", Rows("select entruser from glmast where vochno='26120003'").Rows(0)(0))
+        Assert.Equal(1, Lines("26120003").Rows.Count)
+        Assert.Equal(2, Lines("26120004").Rows.Count)
     End Sub
 
     <Fact>
