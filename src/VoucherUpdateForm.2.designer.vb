@@ -3,17 +3,17 @@ Partial Class VoucherUpdateForm
 
     Friend WithEvents lblLine As System.Windows.Forms.Label
     Friend WithEvents ToolStrip As System.Windows.Forms.ToolStrip
-    Friend WithEvents SaveButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdSav As System.Windows.Forms.ToolStripButton
     Friend WithEvents cmdRev As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmdDel As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents PreviewButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdPrvw As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmdExt As System.Windows.Forms.ToolStripButton
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents txtMessage As System.Windows.Forms.ToolStripStatusLabel
-    Friend WithEvents NewButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdNew As System.Windows.Forms.ToolStripButton
     Friend WithEvents cmdEdt As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
@@ -46,9 +46,9 @@ Partial Class VoucherUpdateForm
     Friend WithEvents Label24 As System.Windows.Forms.Label
     Friend WithEvents Label25 As System.Windows.Forms.Label
     Friend WithEvents updtuser As System.Windows.Forms.TextBox
-    Friend WithEvents UpdateDateTimeBox As System.Windows.Forms.TextBox
+    Friend WithEvents updtdttm As System.Windows.Forms.TextBox
     Friend WithEvents entruser As System.Windows.Forms.TextBox
-    Friend WithEvents EnterDateTimeBox As System.Windows.Forms.TextBox
+    Friend WithEvents entrdttm As System.Windows.Forms.TextBox
     Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
     Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents BAdd As System.Windows.Forms.ToolStripButton

@@ -134,9 +134,9 @@ Partial Public Class VoucherUpdateForm
             Tcramount.Text = 0
             docname.Text = ""
             entruser.Text = ""
-            EnterDateTimeBox.Text = ""
+            entrdttm.Text = ""
             updtuser.Text = ""
-            UpdateDateTimeBox.Text = ""
+            updtdttm.Text = ""
             cancuser.Text = ""
             cancdttm.Text = ""
             ' CurRec is 0 when there is no record. In add mode that means a new voucher, which
@@ -173,9 +173,9 @@ Partial Public Class VoucherUpdateForm
                         End If
                     End If
                     entruser.Text = IIf(IsDBNull(oDt.Rows(0)("entruser")), "", oDt.Rows(0)("entruser"))
-                    EnterDateTimeBox.Text = IIf(IsDBNull(oDt.Rows(0)("entrdttm")), "", oDt.Rows(0)("entrdttm"))
+                    entrdttm.Text = IIf(IsDBNull(oDt.Rows(0)("entrdttm")), "", oDt.Rows(0)("entrdttm"))
                     updtuser.Text = IIf(IsDBNull(oDt.Rows(0)("updtuser")), "", oDt.Rows(0)("updtuser"))
-                    UpdateDateTimeBox.Text = IIf(IsDBNull(oDt.Rows(0)("updtdttm")), "", oDt.Rows(0)("updtdttm"))
+                    updtdttm.Text = IIf(IsDBNull(oDt.Rows(0)("updtdttm")), "", oDt.Rows(0)("updtdttm"))
                     cancuser.Text = IIf(IsDBNull(oDt.Rows(0)("cancuser")), "", oDt.Rows(0)("cancuser"))
                     cancdttm.Text = IIf(IsDBNull(oDt.Rows(0)("cancdttm")), "", oDt.Rows(0)("cancdttm"))
 
@@ -234,37 +234,37 @@ Partial Public Class VoucherUpdateForm
     End Sub
 
     Private Sub ButtRefr()
-        NewButton.Enabled = False
+        cmdNew.Enabled = False
         cmdEdt.Enabled = False
         cmdDel.Enabled = False
-        SaveButton.Enabled = False
+        cmdSav.Enabled = False
         cmdRev.Enabled = False
         cmdExt.Enabled = True
-        PreviewButton.Enabled = False
+        cmdPrvw.Enabled = False
         cmdPrev.Enabled = False
         cmdNext.Enabled = False
         cmdCopy.Enabled = False
         If AddMode = VariantType.Empty Then
-            NewButton.Enabled = AlowAdd
+            cmdNew.Enabled = AlowAdd
             ' Edit and delete need the access right, a loaded voucher, and a voucher that is
             ' neither cancelled nor locked. Preview still works for a locked voucher but not for a
             ' cancelled one. Copy needs only a loaded voucher.
             cmdEdt.Enabled = (AlowEdt And CurRec > 0 And Not isCancel.Visible And Not islocked.Visible)
             cmdDel.Enabled = (AlowDel And CurRec > 0 And Not isCancel.Visible And Not islocked.Visible)
-            PreviewButton.Enabled = (AlowPrnt And CurRec > 0 And Not isCancel.Visible)
+            cmdPrvw.Enabled = (AlowPrnt And CurRec > 0 And Not isCancel.Visible)
             cmdCopy.Enabled = (CurRec > 0)
 
-            SaveButton.Enabled = False
+            cmdSav.Enabled = False
             cmdRev.Enabled = False
             cmdExt.Enabled = True
             cmdPrev.Enabled = True
             cmdNext.Enabled = True
         Else
-            SaveButton.Enabled = True
+            cmdSav.Enabled = True
             cmdRev.Enabled = True
         End If
     End Sub
-    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewButton.Click
+    Private Sub cmdNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNew.Click
         TabControl1.SelectedTab = TabPage1
         ' A new voucher can be started only from view mode. Setting CurRec to Empty makes RefrForm
         ' clear the fields.

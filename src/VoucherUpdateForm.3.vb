@@ -9,7 +9,7 @@ Imports System.Drawing.Printing
 Partial Public Class VoucherUpdateForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
+    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
         Call RefrTotal()
 
         misErrors = Nothing

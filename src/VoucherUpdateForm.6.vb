@@ -206,7 +206,7 @@ Partial Public Class VoucherUpdateForm
         RefrPrnt(2)
     End Sub
 
-    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
+    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrvw.Click
         RefrPrnt(1)
     End Sub
 

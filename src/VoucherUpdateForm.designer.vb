@@ -9,17 +9,17 @@ Partial Class VoucherUpdateForm
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(VoucherUpdateForm))
         Me.lblLine = New System.Windows.Forms.Label
         Me.ToolStrip = New System.Windows.Forms.ToolStrip
-        Me.NewButton = New System.Windows.Forms.ToolStripButton
+        Me.cmdNew = New System.Windows.Forms.ToolStripButton
         Me.cmdEdt = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator
-        Me.SaveButton = New System.Windows.Forms.ToolStripButton
+        Me.cmdSav = New System.Windows.Forms.ToolStripButton
         Me.cmdRev = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator
         Me.cmdDel = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator5 = New System.Windows.Forms.ToolStripSeparator
         Me.cmdCopy = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator
-        Me.PreviewButton = New System.Windows.Forms.ToolStripButton
+        Me.cmdPrvw = New System.Windows.Forms.ToolStripButton
         Me.ToolStripSeparator10 = New System.Windows.Forms.ToolStripSeparator
         Me.cmdPrev = New System.Windows.Forms.ToolStripButton
         Me.cmdNext = New System.Windows.Forms.ToolStripButton
@@ -59,9 +59,9 @@ Partial Class VoucherUpdateForm
         Me.Label24 = New System.Windows.Forms.Label
         Me.Label25 = New System.Windows.Forms.Label
         Me.updtuser = New System.Windows.Forms.TextBox
-        Me.UpdateDateTimeBox = New System.Windows.Forms.TextBox
+        Me.updtdttm = New System.Windows.Forms.TextBox
         Me.entruser = New System.Windows.Forms.TextBox
-        Me.EnterDateTimeBox = New System.Windows.Forms.TextBox
+        Me.entrdttm = New System.Windows.Forms.TextBox
         Me.Panel2 = New System.Windows.Forms.Panel
         Me.linkvochno = New System.Windows.Forms.TextBox
         Me.vochtype = New System.Windows.Forms.TextBox
@@ -108,7 +108,7 @@ Partial Class VoucherUpdateForm
         '
         'ToolStrip
         '
-        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NewButton, Me.cmdEdt, Me.ToolStripSeparator1, Me.SaveButton, Me.cmdRev, Me.ToolStripSeparator2, Me.cmdDel, Me.ToolStripSeparator5, Me.cmdCopy, Me.ToolStripSeparator3, Me.PreviewButton, Me.ToolStripSeparator10, Me.cmdPrev, Me.cmdNext, Me.ToolStripSeparator4, Me.cmdExt})
+        Me.ToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmdNew, Me.cmdEdt, Me.ToolStripSeparator1, Me.cmdSav, Me.cmdRev, Me.ToolStripSeparator2, Me.cmdDel, Me.ToolStripSeparator5, Me.cmdCopy, Me.ToolStripSeparator3, Me.cmdPrvw, Me.ToolStripSeparator10, Me.cmdPrev, Me.cmdNext, Me.ToolStripSeparator4, Me.cmdExt})
         Me.ToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip.Name = "ToolStrip"
         Me.ToolStrip.Size = New System.Drawing.Size(1035, 38)
@@ -116,16 +116,16 @@ Partial Class VoucherUpdateForm
         Me.ToolStrip.TabStop = True
         Me.ToolStrip.Text = "ToolStrip"
         '
-        'NewButton
+        'cmdNew
         '
-        Me.NewButton.AutoSize = False
-        Me.NewButton.Image = CType(resources.GetObject("cmdNew.Image"), System.Drawing.Image)
-        Me.NewButton.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.NewButton.Name = "cmdNew"
-        Me.NewButton.Size = New System.Drawing.Size(40, 33)
-        Me.NewButton.Tag = "F01-08"
-        Me.NewButton.Text = "&New"
-        Me.NewButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdNew.AutoSize = False
+        Me.cmdNew.Image = CType(resources.GetObject("cmdNew.Image"), System.Drawing.Image)
+        Me.cmdNew.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdNew.Name = "cmdNew"
+        Me.cmdNew.Size = New System.Drawing.Size(40, 33)
+        Me.cmdNew.Tag = "F01-08"
+        Me.cmdNew.Text = "&New"
+        Me.cmdNew.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'cmdEdt
         '
@@ -142,16 +142,16 @@ Partial Class VoucherUpdateForm
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 38)
         '
-        'SaveButton
+        'cmdSav
         '
-        Me.SaveButton.AutoSize = False
-        Me.SaveButton.Image = CType(resources.GetObject("cmdSav.Image"), System.Drawing.Image)
-        Me.SaveButton.ImageTransparentColor = System.Drawing.Color.Black
-        Me.SaveButton.Name = "cmdSav"
-        Me.SaveButton.Size = New System.Drawing.Size(40, 33)
-        Me.SaveButton.Tag = "F01-04"
-        Me.SaveButton.Text = "&Save"
-        Me.SaveButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdSav.AutoSize = False
+        Me.cmdSav.Image = CType(resources.GetObject("cmdSav.Image"), System.Drawing.Image)
+        Me.cmdSav.ImageTransparentColor = System.Drawing.Color.Black
+        Me.cmdSav.Name = "cmdSav"
+        Me.cmdSav.Size = New System.Drawing.Size(40, 33)
+        Me.cmdSav.Tag = "F01-04"
+        Me.cmdSav.Text = "&Save"
+        Me.cmdSav.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'cmdRev
         '
@@ -201,16 +201,16 @@ Partial Class VoucherUpdateForm
         Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
         Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 38)
         '
-        'PreviewButton
+        'cmdPrvw
         '
-        Me.PreviewButton.AutoSize = False
-        Me.PreviewButton.Image = CType(resources.GetObject("cmdPrvw.Image"), System.Drawing.Image)
-        Me.PreviewButton.ImageTransparentColor = System.Drawing.Color.Black
-        Me.PreviewButton.Name = "cmdPrvw"
-        Me.PreviewButton.Size = New System.Drawing.Size(50, 33)
-        Me.PreviewButton.Tag = "F01-07"
-        Me.PreviewButton.Text = "Pre&view"
-        Me.PreviewButton.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdPrvw.AutoSize = False
+        Me.cmdPrvw.Image = CType(resources.GetObject("cmdPrvw.Image"), System.Drawing.Image)
+        Me.cmdPrvw.ImageTransparentColor = System.Drawing.Color.Black
+        Me.cmdPrvw.Name = "cmdPrvw"
+        Me.cmdPrvw.Size = New System.Drawing.Size(50, 33)
+        Me.cmdPrvw.Tag = "F01-07"
+        Me.cmdPrvw.Text = "Pre&view"
+        Me.cmdPrvw.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         '
         'ToolStripSeparator10
         '
@@ -561,9 +561,9 @@ Partial Class VoucherUpdateForm
         Me.TabPage4.Controls.Add(Me.Label24)
         Me.TabPage4.Controls.Add(Me.Label25)
         Me.TabPage4.Controls.Add(Me.updtuser)
-        Me.TabPage4.Controls.Add(Me.UpdateDateTimeBox)
+        Me.TabPage4.Controls.Add(Me.updtdttm)
         Me.TabPage4.Controls.Add(Me.entruser)
-        Me.TabPage4.Controls.Add(Me.EnterDateTimeBox)
+        Me.TabPage4.Controls.Add(Me.entrdttm)
         Me.TabPage4.Location = New System.Drawing.Point(4, 22)
         Me.TabPage4.Name = "TabPage4"
         Me.TabPage4.Padding = New System.Windows.Forms.Padding(3)
@@ -643,20 +643,20 @@ Partial Class VoucherUpdateForm
         Me.updtuser.Size = New System.Drawing.Size(103, 21)
         Me.updtuser.TabIndex = 172
         '
-        'UpdateDateTimeBox
+        'updtdttm
         '
-        Me.UpdateDateTimeBox.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.Suggest
-        Me.UpdateDateTimeBox.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
-        Me.UpdateDateTimeBox.BackColor = System.Drawing.Color.White
-        Me.UpdateDateTimeBox.Enabled = False
-        Me.UpdateDateTimeBox.Font = New System.Drawing.Font("Times New Roman", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.UpdateDateTimeBox.ForeColor = System.Drawing.Color.Black
-        Me.UpdateDateTimeBox.Location = New System.Drawing.Point(258, 30)
-        Me.UpdateDateTimeBox.MaxLength = 20
-        Me.UpdateDateTimeBox.Name = "updtdttm"
-        Me.UpdateDateTimeBox.ReadOnly = True
-        Me.UpdateDateTimeBox.Size = New System.Drawing.Size(136, 21)
-        Me.UpdateDateTimeBox.TabIndex = 171
+        Me.updtdttm.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.Suggest
+        Me.updtdttm.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
+        Me.updtdttm.BackColor = System.Drawing.Color.White
+        Me.updtdttm.Enabled = False
+        Me.updtdttm.Font = New System.Drawing.Font("Times New Roman", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.updtdttm.ForeColor = System.Drawing.Color.Black
+        Me.updtdttm.Location = New System.Drawing.Point(258, 30)
+        Me.updtdttm.MaxLength = 20
+        Me.updtdttm.Name = "updtdttm"
+        Me.updtdttm.ReadOnly = True
+        Me.updtdttm.Size = New System.Drawing.Size(136, 21)
+        Me.updtdttm.TabIndex = 171
         '
         'entruser
         '
@@ -673,20 +673,20 @@ Partial Class VoucherUpdateForm
         Me.entruser.Size = New System.Drawing.Size(103, 21)
         Me.entruser.TabIndex = 170
         '
-        'EnterDateTimeBox
+        'entrdttm
         '
-        Me.EnterDateTimeBox.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.Suggest
-        Me.EnterDateTimeBox.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
-        Me.EnterDateTimeBox.BackColor = System.Drawing.Color.White
-        Me.EnterDateTimeBox.Enabled = False
-        Me.EnterDateTimeBox.Font = New System.Drawing.Font("Times New Roman", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.EnterDateTimeBox.ForeColor = System.Drawing.Color.Black
-        Me.EnterDateTimeBox.Location = New System.Drawing.Point(258, 6)
-        Me.EnterDateTimeBox.MaxLength = 20
-        Me.EnterDateTimeBox.Name = "entrdttm"
-        Me.EnterDateTimeBox.ReadOnly = True
-        Me.EnterDateTimeBox.Size = New System.Drawing.Size(136, 21)
-        Me.EnterDateTimeBox.TabIndex = 169
+        Me.entrdttm.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.Suggest
+        Me.entrdttm.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.CustomSource
+        Me.entrdttm.BackColor = System.Drawing.Color.White
+        Me.entrdttm.Enabled = False
+        Me.entrdttm.Font = New System.Drawing.Font("Times New Roman", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.entrdttm.ForeColor = System.Drawing.Color.Black
+        Me.entrdttm.Location = New System.Drawing.Point(258, 6)
+        Me.entrdttm.MaxLength = 20
+        Me.entrdttm.Name = "entrdttm"
+        Me.entrdttm.ReadOnly = True
+        Me.entrdttm.Size = New System.Drawing.Size(136, 21)
+        Me.entrdttm.TabIndex = 169
         '
         'Panel2
         '

@@ -88,7 +88,7 @@ Public Class LineEntryTests
     <Fact>
     Public Sub AddAndDelete_NumberTheLines_AndTheTotalsFollow()
         WithForm(Sub(form)
-                     form.NewButton.PerformClick()
+                     form.cmdNew.PerformClick()
                      AddLine(form, "1", "1100", "1250", "")
                      AddLine(form, "1", "1200", "750", "")
                      AddLine(form, "2", "1100", "", "2000")

@@ -13,15 +13,15 @@ Public Class OpenBrowseTests
                      Assert.Equal("26120002", form.vochno.Text)
                      Assert.Equal(New Date(2026, 12, 5), form.vochdate.Value.Date)
                      Assert.Equal("ADMIN", form.entruser.Text)
-                     Assert.Equal("20261205 11:45", form.UpdateDateTimeBox.Text)
+                     Assert.Equal("20261205 11:45", form.updtdttm.Text)
                      Assert.False(form.isCancel.Visible)
                      Assert.Equal(2, form.DataGridView1.Rows.Count)
                      Assert.Equal("Inter-Branch Account City", form.DataGridView1.Rows(1).Cells("acctdesc").Value)
                      Assert.Equal("750.00", form.Tdramount.Text)
                      Assert.Equal("750.00", form.Tcramount.Text)
                      Assert.Equal("0.00", form.DiffAmnt.Text)
-                     Assert.True(form.NewButton.Enabled And form.cmdEdt.Enabled And form.cmdDel.Enabled And form.PreviewButton.Enabled)
-                     Assert.False(form.SaveButton.Enabled Or form.DataGridView1.ReadOnly = False)
+                     Assert.True(form.cmdNew.Enabled And form.cmdEdt.Enabled And form.cmdDel.Enabled And form.cmdPrvw.Enabled)
+                     Assert.False(form.cmdSav.Enabled Or form.DataGridView1.ReadOnly = False)
                  End Sub)
     End Sub
 

@@ -39,7 +39,7 @@ Public Class PreviewAttachmentTests
         StartSession("update gltran set remarks='<b>Settled</b> & paid' where vochno='26120002' and tranno=1")
         Dim html As String = Nothing
         WithForm(Sub(form)
-                     Answer(Sub() form.PreviewButton.PerformClick(),
+                     Answer(Sub() form.cmdPrvw.PerformClick(),
                             Sub(window)
                                 Assert.IsType(Of ShowHTMLRpt)(window)
                                 html = CStr(GetType(VoucherUpdateForm).GetMethod("ConvertToHtmlFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing))
@@ -60,7 +60,7 @@ Public Class PreviewAttachmentTests
                      Answer(Sub() form.PickFile.PerformClick(), ChooseFile(scan))
                      Assert.Equal("receipt 12.txt", form.docname.Text)
                      Assert.Equal("paid in full", File.ReadAllText(Path.Combine(TestDir, "documents", "receipt 12.txt")))
-                     Answer(Sub() form.SaveButton.PerformClick(), Press(DialogResult.OK))
+                     Answer(Sub() form.cmdSav.PerformClick(), Press(DialogResult.OK))
                      Assert.StartsWith("Backup File [", Messages.Single())
                      Assert.Equal("receipt 12.txt", form.docname.Text)
                      Assert.False(form.cmdClear.Enabled)
@@ -97,7 +97,7 @@ Public Class PreviewAttachmentTests
                      form.cmdEdt.PerformClick()
                      Answer(Sub() form.PickFile.PerformClick(), ChooseFile(scan))
                      TypeCell(form, 0, "remarks", "Settled")
-                     Answer(Sub() form.SaveButton.PerformClick(), Press(DialogResult.OK))
+                     Answer(Sub() form.cmdSav.PerformClick(), Press(DialogResult.OK))
                  End Sub)
         Assert.Contains("530", Messages.Single())
         Assert.Equal("Settled", Rows("select remarks from gltran where vochno='26120002' and tranno=1").Rows(0)(0))
