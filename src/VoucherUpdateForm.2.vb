@@ -39,7 +39,7 @@ Partial Public Class VoucherUpdateForm
             Return MyBase.ProcessCmdKey(msg, keyData)
         End If
     End Function
-    Private Sub POUpdtPUR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VoucherUpdateForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim mVers As String
         Dim mfilename As String
 

@@ -218,7 +218,7 @@ Partial Public Class VoucherUpdateForm
         Me.Cursor = Cursors.Default
         Dim ShowRptFrm As ShowHTMLRpt
         Dim mHtmlstr As String = ""
-        mHtmlstr = Me.ConvertToHtmlFile()
+        mHtmlstr = Me.ConvertToHtml()
 
         Me.Cursor = Cursors.Default
         ShowRptFrm = New ShowHTMLRpt()
@@ -319,7 +319,7 @@ Partial Public Class VoucherUpdateForm
     ''' <summary>
     ''' Returns the HTML as a string for the preview browser. Nothing is written to disk.
     ''' </summary>
-    Private Function ConvertToHtmlFile() As String
+    Private Function ConvertToHtml() As String
         Dim mHtmlstr As String = ""
         Dim stbhtml As StringBuilder = New StringBuilder
 

@@ -32,7 +32,7 @@ Public Class PreviewAttachmentTests
 
     ''' <summary>
     ''' Mono's browser keeps no HTML without an engine, so the test reads the HTML that RefrPrnt
-    ''' hands it from ConvertToHtmlFile while the report window is open.
+    ''' hands it from ConvertToHtml while the report window is open.
     ''' </summary>
     <Fact>
     Public Sub Preview_OpensTheReportWindowWithTheVoucherAsHtml()
@@ -42,7 +42,7 @@ Public Class PreviewAttachmentTests
                      Answer(Sub() form.cmdPrvw.PerformClick(),
                             Sub(window)
                                 Assert.IsType(Of ShowHTMLRpt)(window)
-                                html = CStr(GetType(VoucherUpdateForm).GetMethod("ConvertToHtmlFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing))
+                                html = CStr(GetType(VoucherUpdateForm).GetMethod("ConvertToHtml", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, Nothing))
                                 window.Close()
                             End Sub)
                  End Sub)
