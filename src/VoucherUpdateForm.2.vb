@@ -9,7 +9,7 @@ Partial Public Class VoucherUpdateForm
         If keyPressed = Keys.Enter Then
             ' Enter moves focus to the next control for these control types, so data can be keyed
             ' without the mouse. Other controls get normal Enter handling.
-            Select Case ActiveControl.GetType.Name.Trim.ToString.ToUpper
+            Select Case ActiveControl.GetType.Name.ToUpper
                 Case "NumericUpDown".ToUpper
                     System.Windows.Forms.SendKeys.Send("{tab}")
                     Return True
@@ -49,9 +49,7 @@ Partial Public Class VoucherUpdateForm
 
         ' If the component file is missing, the title shows an empty version.
         If System.IO.File.Exists(sComponentPath & "\" & mfilename) Then
-            Dim myFileVersionInfo As Object
-            myFileVersionInfo = FileVersionInfo.GetVersionInfo(sComponentPath & "\" & mfilename)
-            mVers = myFileVersionInfo.FileVersion.ToString
+            mVers = FileVersionInfo.GetVersionInfo(sComponentPath & "\" & mfilename).FileVersion
         End If
         Me.Text = sMenudesc + " @ " + sCompName & " (" & sUserId & ") " & "Ver. " & mVers
         ' Each position in sAccess grants one right, in the order add, edit, delete, print. For
@@ -122,7 +120,6 @@ Partial Public Class VoucherUpdateForm
 
     Private Sub RefrForm()
         Dim oDt As DataTable
-        Dim tmpDate As String
         ' The fields are cleared and reloaded only in view mode or for a brand-new voucher. In
         ' edit mode, CurRec is already set, so the values on screen are kept.
         If AddMode = VariantType.Empty Or (AddMode = VariantType.Null And CurRec = VariantType.Empty) Then
@@ -179,7 +176,6 @@ Partial Public Class VoucherUpdateForm
                     cancuser.Text = IIf(IsDBNull(oDt.Rows(0)("cancuser")), "", oDt.Rows(0)("cancuser"))
                     cancdttm.Text = IIf(IsDBNull(oDt.Rows(0)("cancdttm")), "", oDt.Rows(0)("cancdttm"))
 
-                    tmpDate = Format(oDt.Rows(0)("vochdate"), "yyyyMMdd")
                     vochdate.Value = oDt.Rows(0)("vochdate")
 
                     If IsDBNull(oDt.Rows(0)("docname")) Then
@@ -308,7 +304,7 @@ Partial Public Class VoucherUpdateForm
                     ' stored as yyyyMMdd too, as in 20240131. A voucher dated on or before the
                     ' last posted date is refused.
                     If tmpDate <= Trim(chkPostdate) Then
-                        ans = MsgBox("Cannot delete transactions in Posted Period", 0, "WARNING")
+                        MsgBox("Cannot delete transactions in Posted Period", MsgBoxStyle.OkOnly, "WARNING")
                         misErrors = misErrors + 1
                     End If
                 End If

@@ -14,19 +14,17 @@ Partial Public Class VoucherUpdateForm
 
         misErrors = Nothing
 
-        Dim res As VariantType
-
         ' Each check runs only while no earlier check failed, so at most one warning is shown.
         If misErrors <= 0 And IsDBNull(vochdate.Value) Then
-            res = MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors <= 0 And Val(DiffAmnt.Text) <> 0 Then
-            res = MsgBox("Difference must be NIL in order to save the voucher", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Difference must be NIL in order to save the voucher", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
         If misErrors <= 0 And DataGridView1.Rows.Count <= IIf(DataGridView1.AllowUserToAddRows, 1, 0) Then
-            res = MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
@@ -36,16 +34,9 @@ Partial Public Class VoucherUpdateForm
         End If
 
 
-        Dim sdttime As String
-        sdttime = Format(vochdate.Value, "yyyyMMdd")
-
-
-        Dim mchkval As Boolean
-
         ' A date rejected by ChckPerd stops the save before any database write.
-        mchkval = ChckPerd(vochdate.Value)
-        If mchkval = False Then
-            res = MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
+        If Not ChckPerd(vochdate.Value) Then
+            MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
 
@@ -140,7 +131,7 @@ NewNumber:
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "Update glmast Set "
 
-            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy-MM-dd").ToString & "',"
+            mQuery = mQuery & "vochdate='" & Format(vochdate.Value, "yyyy-MM-dd") & "',"
             mQuery = mQuery & "corrcode='',"
             mQuery = mQuery & "cheqno='',"
             mQuery = mQuery & "cheqdate='',"
@@ -161,9 +152,6 @@ NewNumber:
 
 
         End If
-
-        Dim mquotes As String
-        mquotes = Chr(34)
 
         ' Existing lines are flagged iscancel=1 before the new lines are inserted. This lets the
         ' delete below remove only the old set, and lets a failed insert be rolled back by
@@ -241,7 +229,7 @@ NewNumber:
 
                 msqlstr = msqlstr + "'" & SqlStr(vochtype.Text) & "','" & SqlStr(vochno.Text) & "'," & mtranno & ","
 
-                msqlstr = msqlstr + "'" & Format(vochdate.Value, "yyyy-MM-dd").ToString & "',"
+                msqlstr = msqlstr + "'" & Format(vochdate.Value, "yyyy-MM-dd") & "',"
 
                 If IsDBNull(DataGridView1.Rows(curLoopCount).Cells("acctcode").Value) Then
                     msqlstr = msqlstr + "'',"
@@ -503,7 +491,7 @@ skipit:
         With Me.DataGridView1
             ' The first cell of the new row gets the next line number, one more than the current
             ' row count, not counting the grid's new-row line.
-            Call .Rows.Add(New Object() {Val(Me.DataGridView1.Rows.Count.ToString) + IIf(.AllowUserToAddRows, 0, 1)})
+            Call .Rows.Add(New Object() {.Rows.Count + IIf(.AllowUserToAddRows, 0, 1)})
         End With
         On Error GoTo 0
 

@@ -99,7 +99,6 @@ Partial Public Class VoucherUpdateForm
         ' Newest vouchers come first, and each voucher's lines stay together in line order.
         mFindQuery &= "order by a.Vochdate desc,a.vochtype,a.vochno desc,a.tranno "
 
-        dtFindHelpData = New System.Data.DataTable("FindHelpData")
         dtFindHelpData = DBFunctions.getdata(DBFunctions.dsnCompType, DBFunctions.dsnCompStr, mFindQuery)
         FindGrid.DataSource = dtFindHelpData.DefaultView
         With FindGrid
@@ -320,7 +319,6 @@ Partial Public Class VoucherUpdateForm
     ''' Returns the HTML as a string for the preview browser. Nothing is written to disk.
     ''' </summary>
     Private Function ConvertToHtml() As String
-        Dim mHtmlstr As String = ""
         Dim stbhtml As StringBuilder = New StringBuilder
 
         stbhtml.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -539,8 +537,7 @@ Partial Public Class VoucherUpdateForm
 
         stbhtml.Append("</html>")
 
-        mHtmlstr = stbhtml.ToString()
-        Return mHtmlstr
+        Return stbhtml.ToString()
     End Function
 
 End Class
