@@ -136,9 +136,9 @@ Partial Public Class VoucherUpdateForm
             updtdttm.Text = ""
             cancuser.Text = ""
             cancdttm.Text = ""
-            ' CurRec is 0 when there is no record. In add mode that means a new voucher, which
-            ' shows a placeholder number until it is saved.
-            If CurRec <= 0 Then
+            ' CurRec is Empty when there is no record. In add mode that means a new voucher,
+            ' which shows a placeholder number until it is saved.
+            If CurRec <= VariantType.Empty Then
                 If AddMode = VariantType.Null Then
                     vochno.Text = "**NEW**"
                     vochdate.Value = Now
@@ -197,23 +197,23 @@ Partial Public Class VoucherUpdateForm
         TabControl1.SelectedTab = TabPage1
         ' The date can be changed only while adding or editing, and only when sEdtdateAlow permits
         ' it.
-        If AddMode >= 1 And sEdtdateAlow >= 1 Then
+        If AddMode >= VariantType.Null And sEdtdateAlow >= 1 Then
             vochdate.Enabled = True
         Else
             vochdate.Enabled = False
         End If
-        DataGridView1.ReadOnly = AddMode < 1
+        DataGridView1.ReadOnly = AddMode < VariantType.Null
         ShowRemarks.Visible = False
-        BAdd.Enabled = AddMode >= 1
-        BDel.Enabled = AddMode >= 1
+        BAdd.Enabled = AddMode >= VariantType.Null
+        BDel.Enabled = AddMode >= VariantType.Null
         docname.ReadOnly = True
-        PickFile.Enabled = AddMode >= 1
-        cmdClear.Enabled = AddMode >= 1
+        PickFile.Enabled = AddMode >= VariantType.Null
+        cmdClear.Enabled = AddMode >= VariantType.Null
         ' Viewing the attached document is allowed only in view mode. Picking or clearing a
         ' document is allowed only while adding or editing.
-        cmdView.Enabled = AddMode <= 0
+        cmdView.Enabled = AddMode <= VariantType.Empty
 
-        If AddMode <= 0 Then
+        If AddMode <= VariantType.Empty Then
             DataGridView1.AllowUserToAddRows = False
         Else
             DataGridView1.AllowUserToAddRows = True
@@ -245,10 +245,10 @@ Partial Public Class VoucherUpdateForm
             ' Edit and delete need the access right, a loaded voucher, and a voucher that is
             ' neither cancelled nor locked. Preview still works for a locked voucher but not for a
             ' cancelled one. Copy needs only a loaded voucher.
-            cmdEdt.Enabled = (AlowEdt And CurRec > 0 And Not isCancel.Visible And Not islocked.Visible)
-            cmdDel.Enabled = (AlowDel And CurRec > 0 And Not isCancel.Visible And Not islocked.Visible)
-            cmdPrvw.Enabled = (AlowPrnt And CurRec > 0 And Not isCancel.Visible)
-            cmdCopy.Enabled = (CurRec > 0)
+            cmdEdt.Enabled = (AlowEdt And CurRec > VariantType.Empty And Not isCancel.Visible And Not islocked.Visible)
+            cmdDel.Enabled = (AlowDel And CurRec > VariantType.Empty And Not isCancel.Visible And Not islocked.Visible)
+            cmdPrvw.Enabled = (AlowPrnt And CurRec > VariantType.Empty And Not isCancel.Visible)
+            cmdCopy.Enabled = (CurRec > VariantType.Empty)
 
             cmdSav.Enabled = False
             cmdRev.Enabled = False

@@ -248,20 +248,20 @@ Partial Public Class VoucherUpdateForm
     End Sub
     Private Sub DataGridView1_CellClick(ByVal sender As Object,
             ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
-        ' Clicks, edits and F2 do nothing while AddMode is below 1, so a loaded voucher stays
-        ' view-only until AddMode is raised.
-        If AddMode < 1 Then Return
+        ' Clicks, edits and F2 do nothing while AddMode is Empty, so a loaded voucher stays
+        ' view-only until New, Edit or Copy sets AddMode to Null.
+        If AddMode < VariantType.Null Then Return
         ' A click passes the clicked row with both flags False.
         Datagridupdate1(e.RowIndex, False, False) : Return
     End Sub
     Private Sub DataGridView1_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
-        If AddMode < 1 Then Return
+        If AddMode < VariantType.Null Then Return
         ' Ending an edit passes the edited row with the last flag True.
         Datagridupdate1(e.RowIndex, False, True) : Return
     End Sub
 
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
-        If AddMode < 1 Then Return
+        If AddMode < VariantType.Null Then Return
         Select Case e.KeyCode
             ' F2 always passes row 0, whatever row is current, with both flags True.
             Case Keys.F2 : Datagridupdate1(0, True, True)

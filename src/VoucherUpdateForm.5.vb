@@ -13,7 +13,7 @@ Partial Public Class VoucherUpdateForm
             ' The empty Then branch makes this the pass case. Without an add or edit mode, with a
             ' read-only grid, or with no rows, the method returns before touching the status text
             ' or the totals.
-            If AddMode > 0 And Not .ReadOnly And .RowCount > 0 Then
+            If AddMode > VariantType.Empty And Not .ReadOnly And .RowCount > 0 Then
             Else
                 Exit Sub
             End If

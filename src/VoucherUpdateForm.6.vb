@@ -295,9 +295,9 @@ Partial Public Class VoucherUpdateForm
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
-        ' Only clears outside edit mode. VariantType.Empty is 0, so a loaded voucher keeps its
-        ' attachment name, while a copy (Null = 1) can drop it.
-        If AddMode >= 1 Then docname.Text = ""
+        ' Clears only while adding or editing (AddMode Null), so a voucher in view keeps its
+        ' attachment name.
+        If AddMode >= VariantType.Null Then docname.Text = ""
     End Sub
 
     Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
