@@ -164,7 +164,7 @@ Partial Public Class VoucherUpdateForm
 
                 Else
                     vochno.Text = mVochNo
-                    ' Loading from the search grid always puts the form in edit mode for an
+                    ' Loading from the search grid always puts the form in view mode on the
                     ' existing voucher.
                     AddMode = VariantType.Empty
                     ' Changing the tab here also raises SelectedIndexChanged, which runs ButtRefr
@@ -302,7 +302,7 @@ Partial Public Class VoucherUpdateForm
 
     Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
-        ' The copy happens only from edit mode. A second click while already in copy mode does not
+        ' The copy happens only from view mode. A second click while already in copy mode does not
         ' reset the number or date again. The grid lines stay as they are and become the new
         ' voucher's lines.
         If AddMode = VariantType.Empty Then
